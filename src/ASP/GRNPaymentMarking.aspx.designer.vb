@@ -7,6 +7,7 @@ Imports System.Web.UI.WebControls
 Namespace ASP
     Public Class pharmacystore_grnpaymentmarking_aspx
         Inherits PharmacyStore_GRNPaymentMarking
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Public Sub New()
             Me.AppRelativeVirtualPath = "~/PharmacyStore/GRNPaymentMarking.aspx"
