@@ -87,7 +87,7 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
             If txtToDate.Value.Trim.Length > 0 Then
                 If Not _genFn.ConvertToDate(txtToDate.Value.Trim, EndDate, "dd/MM/yyyy") Then
                     _genFn.RunScript(Me, "ShowError('Warning','Invalid To Date ');", True)
-                    txtFrmDate.Focus()
+                    txtToDate.Focus()
                     Exit Sub
                 End If
             End If
@@ -137,7 +137,7 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
             If txtToDate.Value.Trim.Length > 0 Then
                 If Not _genFn.ConvertToDate(txtToDate.Value.Trim, EndDate, "dd/MM/yyyy") Then
                     _genFn.RunScript(Me, "ShowError('Warning','Invalid To Date ');", True)
-                    txtFrmDate.Focus()
+                    txtToDate.Focus()
                     Exit Sub
                 End If
             End If
@@ -363,9 +363,9 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
         ' The filter is regex-escaped so characters such as "." or "(" match literally.
         For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(text, System.Text.RegularExpressions.Regex.Escape(filter), System.Text.RegularExpressions.RegexOptions.IgnoreCase)
             sbOut.Append(HttpUtility.HtmlEncode(text.Substring(pos, m.Index - pos)))
-            ' The match is shown with the filter as typed, not the text's own casing. For example,
-            ' "Apex Pharma" with "PHA" gives "Apex " plus a red "PHA" plus "rma".
-            sbOut.Append("<span style='color:red'>").Append(HttpUtility.HtmlEncode(filter)).Append("</span>")
+            ' The match is shown in the text's own casing. For example, "Apex Pharma" with "PHA"
+            ' gives "Apex " plus a red "Pha" plus "rma".
+            sbOut.Append("<span style='color:red'>").Append(HttpUtility.HtmlEncode(m.Value)).Append("</span>")
             pos = m.Index + m.Length
         Next
         sbOut.Append(HttpUtility.HtmlEncode(text.Substring(pos)))

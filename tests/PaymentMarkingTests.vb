@@ -44,6 +44,10 @@ Public Class PaymentMarkingTests
         site.PostBack("GRNsearchBtn", New Dictionary(Of String, String) From {{"txtFrmDate", Date.Today.AddDays(1).ToString("dd/MM/yyyy")}})
         Assert.Contains("From Date Cannot be Greater than To Date", site.Html)
 
+        site.PostBack("GRNsearchBtn", New Dictionary(Of String, String) From {{"txtToDate", "31/02/2026"}})
+        Assert.Contains("Invalid To Date", site.Html)
+        Assert.Contains("WebForm_AutoFocus('txtToDate')", site.Html)
+
         site.PostBack("GRNsearchBtn", New Dictionary(Of String, String) From {{"txtFrmDate", "31/02/2026"}})
         Assert.Contains("Invalid From Date", site.Html)
     End Sub

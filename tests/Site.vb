@@ -17,6 +17,8 @@ Public Class Site
     Public Html As String
 
     Public Sub New(Optional ByVal backDays As Integer = 7)
+        ' Mono renders the focus script only for a browser that it knows.
+        Client.DefaultRequestHeaders.UserAgent.ParseAdd("Mozilla/5.0 (X11; Linux x86_64) Chrome/120.0 Safari/537.36")
         Execute("INSERT INTO store VALUES (@p0, 'Store ' || @p0, 'HO', @p1); INSERT INTO supplier VALUES (@p0, 'APEX PHARMA', @p0);" &
                 " INSERT INTO users VALUES (@p0, 'User ' || @p0)", Code, backDays)
     End Sub
