@@ -24,6 +24,7 @@ Public Class PaymentMarkingTests
         Assert.False(site.Lists("000203"))
         Assert.False(site.Lists("000204"))
         Assert.False(site.Lists("000205"))
+        Assert.Matches("id=""ItemTable""((?!</table>)[\s\S])*000201", site.Html)
         Assert.Contains("value=""" & Date.Today.AddDays(-7).ToString("dd/MM/yyyy") & """", site.Html)
         Assert.Contains("value=""" & Date.Today.ToString("dd/MM/yyyy") & """", site.Html)
     End Sub

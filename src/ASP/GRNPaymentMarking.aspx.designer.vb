@@ -48,6 +48,7 @@ Namespace ASP
             parser.AddParsedSubObject(BuildStyleSheetLink("../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css"))
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
             parser.AddParsedSubObject(BuildStyleSheetLink("../CSS/jquery-DT-pagination.css"))
+            parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    <script src=""../Scripts/GRNPaymentMarking.js"" type=""text/javascript""></script>"))
             parser.AddParsedSubObject(New LiteralControl(String.Join(vbCrLf, New String() {
                 "",
                 "    <style type=""text/css"">",
@@ -244,7 +245,6 @@ Namespace ASP
                 "                                            <tr>",
                 "                                            </tr>",
                 "                                        </thead>",
-                "                                    </table>",
                 "                                "})))
         End Sub
 
