@@ -64,6 +64,12 @@ Public Class PaymentMarkingTests
         site.PostBack("btnSave")
         Assert.Contains("Please select one item", site.Html)
 
+        ' Remarks too long for the second row fail its update, and the first row's is rolled back.
+        site.PostBack("btnSave", New Dictionary(Of String, String) From {
+            {site.Row(full) & "$ChkFullypaid", "on"}, {site.Row(part) & "$ChkParPaid", "on"}, {site.Row(part) & "$txtRemarks", New String("x"c, 501)}})
+        Assert.Contains("Data Not Saved", site.Html)
+        Assert.Equal("N", Site.Execute("SELECT puc_paidstatus FROM grn WHERE puc_slno = @p0", full))
+
         site.PostBack("btnSave", New Dictionary(Of String, String) From {
             {site.Row(full) & "$ChkFullypaid", "on"}, {site.Row(part) & "$ChkParPaid", "on"}, {site.Row(part) & "$txtRemarks", "it's due"}})
         Assert.Contains("Data Saved Successfully", site.Html)
