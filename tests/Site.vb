@@ -34,11 +34,11 @@ Public Class Site
         End Using
     End Function
 
-    ''' <summary>Inserts a GRN of the given store (this one's by default) dated daysAgo; returns its PUC_SLNO.</summary>
-    Public Function AddGrn(ByVal puNo As String, ByVal daysAgo As Integer, Optional ByVal status As String = "N", Optional ByVal store As String = Nothing) As Integer
+    ''' <summary>Inserts a GRN of this store and its supplier dated daysAgo; returns its PUC_SLNO.</summary>
+    Public Function AddGrn(ByVal puNo As String, ByVal daysAgo As Integer, Optional ByVal status As String = "N") As Integer
         Return Execute("INSERT INTO grn (pu_no, pud_date, puc_billno, pud_billdate, su_code, st_code, pun_amount, puc_paidstatus)" &
                        " VALUES (@p0, current_date - @p1, 'B' || @p0, current_date - @p1, @p2, @p2, 100, @p3) RETURNING puc_slno",
-                       puNo, daysAgo, If(store, Code), status)
+                       puNo, daysAgo, Code, status)
     End Function
 
     Public Sub SignIn()
