@@ -17,9 +17,14 @@ if [ ${#missing[@]} -gt 0 ]; then
     DEBIAN_FRONTEND=noninteractive apt-get install -y "${missing[@]}"
 fi
 
-read -r version cluster _ < <(pg_lsclusters -h | head -n 1)
-pg_ctlcluster "$version" "$cluster" start 2>/dev/null || true
-until runuser -u postgres -- pg_isready -q; do sleep 1; done
+read -r version cluster port status _ < <(pg_lsclusters -h | head -n 1)
+if [ "$status" = down ]; then
+    # A machine copied while its server ran keeps the socket's lock, whose PID may now be another
+    # process's; the server would then refuse to start.
+    rm -f /var/run/postgresql/.s.PGSQL."$port".lock
+    pg_ctlcluster "$version" "$cluster" start
+fi
+timeout 60 bash -c 'until runuser -u postgres -- pg_isready -q; do sleep 1; done'
 sql() { runuser -u postgres -- psql -tAc "$1"; }
 [ "$(sql "SELECT 1 FROM pg_roles WHERE rolname = 'grnpayment'")" = 1 ] || sql "CREATE ROLE grnpayment LOGIN PASSWORD 'grnpayment'"
 [ "$(sql "SELECT 1 FROM pg_database WHERE datname = 'grnpayment'")" = 1 ] || sql "CREATE DATABASE grnpayment OWNER grnpayment"
