@@ -43,7 +43,5 @@ if [ "$1" = start ]; then
     wait
 else
     timeout 120 bash -c 'until curl -s -o /dev/null http://127.0.0.1:8080/Login.aspx; do sleep 1; done'
-    status=0
-    dotnet test tests/Tests.vbproj || status=$?
-    exit $status
+    dotnet test tests/Tests.vbproj
 fi
