@@ -54,11 +54,6 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
                 FillRepeater("")
                 FillGrnPaidrepeater("")
             Else
-                Dim dt As New DataTable
-                Dim dta As New DataTable
-                Dim GRNSearchBLL As New GRNSearchBLL
-
-
                 ' Short note numbers are zero-padded to six characters before searching, e.g.
                 ' "123" becomes "000123". Longer input is left unchanged. The padded value is
                 ' written back so the box shows what was searched.
@@ -75,7 +70,6 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
         Try
             Dim dt As New DataTable
             Dim GRNSearchBLL As New GRNSearchBLL
-            Dim LabResultBLL As New LabResultBLL
             Dim StartDate, EndDate As Date
             If txtFrmDate.Value.Trim.Length > 0 Then
                 If Not _genFn.ConvertToDate(txtFrmDate.Value.Trim, StartDate, "dd/MM/yyyy") Then
@@ -125,7 +119,6 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
         Try
             Dim dt As New DataTable
             Dim GRNSearchBLL As New GRNSearchBLL
-            Dim LabResultBLL As New LabResultBLL
             Dim StartDate, EndDate As Date
             If txtFrmDate.Value.Trim.Length > 0 Then
                 If Not _genFn.ConvertToDate(txtFrmDate.Value.Trim, StartDate, "dd/MM/yyyy") Then
@@ -296,11 +289,8 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
     <WebMethod()>
     Public Shared Function LoadAjax(ByVal paramData As Dictionary(Of String, String)) As String
 
-        Dim LabResultBLL As New LabResultBLL
         Dim dt As New DataTable
         Dim sb As New System.Text.StringBuilder
-        sb.Append("")
-        Dim LstQuery As String = ""
         Try
             ' A missing session user code has length 0. In that case an expiry message is returned
             ' instead of data.
