@@ -24,7 +24,6 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
 
             End If
 
-            Dim _genBllFn As New GenFunction
             If Not IsPostBack Then
 
                 ' The default range runs from today back by the store's pending-request back-days.
@@ -32,7 +31,7 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
                 ' exists, it is today only.
                 txtFrmDate.Value = DateTime.Now.AddDays(-intstrqdays).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                 txtToDate.Value = DateTime.Now.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
-                _genBllFn.CheckSession()
+                _genFn.CheckSession()
                 FillRepeater("")
             End If
 
@@ -40,10 +39,9 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
             ' is re-applied to freshly rendered rows. The fill methods use the same type and key,
             ' so the script is emitted only once per response.
             ScriptManager.RegisterClientScriptBlock(Me, Me.GetType(), "getscript", "setPageNation();setDatatable();", True)
-            _genBllFn.CheckSession()
+            _genFn.CheckSession()
 
         Catch ex As Exception
-            Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
@@ -62,7 +60,6 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
                 FillGrnPaidrepeater(GRNsearchTxt.Text.PadLeft(6, "0"c))
             End If
         Catch ex As Exception
-            Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
@@ -111,7 +108,6 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
             ScriptManager.RegisterClientScriptBlock(Me, Me.GetType(), "getscript", "setPageNation();setDatatable();", True)
 
         Catch ex As Exception
-            Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
@@ -152,7 +148,6 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
             ScriptManager.RegisterClientScriptBlock(Me, Me.GetType(), "getscript", "setPageNation();setDatatable();", True)
 
         Catch ex As Exception
-            Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
         End Try
     End Sub
