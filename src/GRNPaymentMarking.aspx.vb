@@ -90,7 +90,7 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
                 Exit Sub
             End If
             Dim SUCode As String = ""
-            Dim VarHoCode As String = ""
+            Dim VarStoreCounter As String = ""
             ' The hidden name is set only when a suggestion is picked. Typed text that differs
             ' from it is rejected, so a supplier filter is applied only after a selection.
             If Len(Trim(txtSupplierName.Value)) > 0 And txtSupplierName.Value <> hidSupplierName.Value Then
@@ -100,8 +100,8 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
                 SUCode = hidSupplierCode.Value
             End If
             ' Results are always scoped to the store counter held in session.
-            VarHoCode = Session("StoreCounter")
-            dt = GRNSearchBLL.GRNPaymentList(StartDate, EndDate, grno, SUCode, VarHoCode)
+            VarStoreCounter = Session("StoreCounter")
+            dt = GRNSearchBLL.GRNPaymentList(StartDate, EndDate, grno, SUCode, VarStoreCounter)
             rptGRNWiseSearch.DataSource = dt
             rptGRNWiseSearch.DataBind()
 
@@ -131,7 +131,7 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
                 End If
             End If
             Dim SUCode As String = ""
-            Dim VarHoCode As String = ""
+            Dim VarStoreCounter As String = ""
             ' Same supplier rule as the unpaid list. This keeps both views filtered by the same
             ' selection.
             If Len(Trim(txtSupplierName.Value)) > 0 And txtSupplierName.Value <> hidSupplierName.Value Then
@@ -140,8 +140,8 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
             ElseIf Len(Trim(txtSupplierName.Value)) > 0 And Len(Trim(hidSupplierCode.Value)) Then
                 SUCode = hidSupplierCode.Value
             End If
-            VarHoCode = Session("StoreCounter")
-            dt = GRNSearchBLL.GRNPaidList(StartDate, EndDate, grno, SUCode, VarHoCode)
+            VarStoreCounter = Session("StoreCounter")
+            dt = GRNSearchBLL.GRNPaidList(StartDate, EndDate, grno, SUCode, VarStoreCounter)
             RptPaidGrn.DataSource = dt
             RptPaidGrn.DataBind()
 
@@ -152,8 +152,8 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
         End Try
     End Sub
     Protected Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.ServerClick
-        Dim Chkrows As New CheckBox
-        Dim ChkParPaid As New CheckBox
+        Dim ChkFullypaid As CheckBox
+        Dim ChkParPaid As CheckBox
         Dim GRNPayments As New GRNPaymentDto
         Dim GRNPaymentDetails As New List(Of GRNPaymentDetailsDto)
         Dim blncheck As Boolean
@@ -166,11 +166,11 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
             Exit Sub
         End If
         For Cnt = 0 To rptGRNWiseSearch.Items.Count - 1
-            Chkrows = DirectCast(rptGRNWiseSearch.Items(Cnt).FindControl("ChkFullypaid"), CheckBox)
+            ChkFullypaid = DirectCast(rptGRNWiseSearch.Items(Cnt).FindControl("ChkFullypaid"), CheckBox)
             ChkParPaid = DirectCast(rptGRNWiseSearch.Items(Cnt).FindControl("ChkParPaid"), CheckBox)
             ' This pass only establishes that at least one row is ticked. It stops at the first
             ' ticked row.
-            If Chkrows.Checked = True Or ChkParPaid.Checked = True Then
+            If ChkFullypaid.Checked = True Or ChkParPaid.Checked = True Then
                 blncheck = True
                 Exit For
             End If
@@ -185,15 +185,15 @@ Partial Public Class PharmacyStore_GRNPaymentMarking
         Dim rowindex As Integer
         Dim GRNPayment As GRNPaymentDetailsDto
         For rowindex = 0 To rptGRNWiseSearch.Items.Count - 1
-            Chkrows = DirectCast(rptGRNWiseSearch.Items(rowindex).FindControl("ChkFullypaid"), CheckBox)
+            ChkFullypaid = DirectCast(rptGRNWiseSearch.Items(rowindex).FindControl("ChkFullypaid"), CheckBox)
             ChkParPaid = DirectCast(rptGRNWiseSearch.Items(rowindex).FindControl("ChkParPaid"), CheckBox)
-            If Chkrows.Checked = True Or ChkParPaid.Checked Then
+            If ChkFullypaid.Checked = True Or ChkParPaid.Checked Then
                 GRNPayment = New GRNPaymentDetailsDto
                 GRNPayment.PucSlno = Trim(CType(rptGRNWiseSearch.Items(rowindex).FindControl("Puc_Slno"), HtmlControls.HtmlInputHidden).Value)
                 ' Apostrophes are removed from remarks before saving.
                 GRNPayment.Remarks = Trim(CType(rptGRNWiseSearch.Items(rowindex).FindControl("txtRemarks"), HtmlControls.HtmlTextArea).Value).Replace("'", "")
                 ' If both boxes are ticked, fully paid takes precedence over partly paid.
-                If Chkrows.Checked = True Then
+                If ChkFullypaid.Checked = True Then
                     GRNPayment.PaidStatus = "F"
                 ElseIf ChkParPaid.Checked = True Then
                     GRNPayment.PaidStatus = "P"
